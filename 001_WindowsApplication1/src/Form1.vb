@@ -33,8 +33,8 @@ Public Class Form1
         ''' </summary>
         Public ReadOnly Property BytesPerSecond() As Integer
             Get
-                ' The product is taken before the integer division, for example 44100 * 2 * 16 \ 8
-                ' = 176400. The product has to fit in an Integer.
+                ' The product is taken before the integer division, for example 44100 * 1 * 16 \ 8
+                ' = 88200. The product has to fit in an Integer.
                 Return (SampleRate * NumberChanels * BitsPerSample) \ 8
             End Get
         End Property
@@ -44,7 +44,7 @@ Public Class Form1
         ''' </summary>
         Public ReadOnly Property BlockAlign() As Short
             Get
-                ' For 2 channels of 16 bits this gives 2 * 16 \ 8 = 4 bytes per sample frame.
+                ' For 1 channel of 16 bits this gives 1 * 16 \ 8 = 2 bytes per sample frame.
                 Return (NumberChanels * BitsPerSample) \ 8
             End Get
         End Property
@@ -179,6 +179,7 @@ Public Class Form1
 
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
                 Me.bwWriter.Write(bytConvertedElongations)
+                Me.intCurrentLength += bytConvertedElongations.Length
 
             End If
 
@@ -214,6 +215,7 @@ Public Class Form1
 
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
                 Me.bwWriter.Write(bytConvertedElongations)
+                Me.intCurrentLength += bytConvertedElongations.Length
 
             End If
 
@@ -247,6 +249,7 @@ Public Class Form1
 
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
                 Me.bwWriter.Write(bytConvertedElongations)
+                Me.intCurrentLength += bytConvertedElongations.Length
 
             End If
 
@@ -282,7 +285,7 @@ Public Class Form1
                 ' This point is reached only when the marshalled element size matches the sample
                 ' width, for example a 2-byte structure for 16 bits per sample.
                 lngOldPosition = Me.strmStream.Position
-                ReDim bytConvertedElongations(Buffer.ByteLength(elongations) - 1)
+                ReDim bytConvertedElongations(intSize * elongations.Length - 1)
 
                 For intC = 0 To elongations.Length - 1
                     ' Each element lands at offset intSize * intC, so element 3 of a 2-byte type
@@ -298,6 +301,7 @@ Public Class Form1
 
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
                 Me.bwWriter.Write(bytConvertedElongations)
+                Me.intCurrentLength += bytConvertedElongations.Length
 
             Else
                 Throw New FormatException(String.Format("The current sound generator does not support elongations of the type {0}.", tybElements.FullName))
@@ -358,9 +362,10 @@ Public Class Form1
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
-                ' This write leaves the stream just past the data size field, and the samples
-                ' below are written from there.
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
+                Me.intCurrentLength += intFinalBufferLength
+                ' The samples go where the data left off, after those already appended.
+                Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
                 ' Whole periods go out first, then a rounded share of one period for the fraction.
                 ' For example, 0.5 s at 5 Hz is 2.5 periods: two full buffers of 17640 bytes, then
@@ -422,6 +427,9 @@ Public Class Form1
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
+                Me.intCurrentLength += intFinalBufferLength
+                ' The samples go where the data left off, after those already appended.
+                Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
                 For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
                     Me.bwWriter.Write(bytOneBuer)
@@ -479,6 +487,9 @@ Public Class Form1
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
+                Me.intCurrentLength += intFinalBufferLength
+                ' The samples go where the data left off, after those already appended.
+                Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
                 For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
                     Me.bwWriter.Write(bytOneBuer)
@@ -520,9 +531,9 @@ Public Class Form1
 
 
         msBuffer = New MemoryStream
-        ' The settings are format tag 1, 2 channels, 44100 Hz and 16 bits, which gives 176400
-        ' bytes per second and a block align of 4.
-        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+        ' The settings are format tag 1, 1 channel, 44100 Hz and 16 bits, which gives 88200
+        ' bytes per second and a block align of 2.
+        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
         spPlayer = New SoundPlayer
 
 
@@ -552,7 +563,7 @@ Public Class Form1
 
         Dim Tone As Integer
         msBuffer = New MemoryStream
-        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
         spPlayer = New SoundPlayer
 
 
@@ -576,7 +587,7 @@ Public Class Form1
 
         Dim Tone As Integer
         msBuffer = New MemoryStream
-        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
         spPlayer = New SoundPlayer
 
 
@@ -601,7 +612,7 @@ Public Class Form1
 
         Dim Tone As Integer
         msBuffer = New MemoryStream
-        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+        sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
         spPlayer = New SoundPlayer
 
 
@@ -730,7 +741,7 @@ Public Class Form1
 
             Dim Tone As Integer
             msBuffer = New MemoryStream
-            sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+            sgGenerator = New SoundGenerator(msBuffer, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
             spPlayer = New SoundPlayer
 
 

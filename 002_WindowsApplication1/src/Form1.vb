@@ -15,8 +15,8 @@ Public Class Form1
         If Frequency <= 0 Then Return
 
         Dim MemoryStream As New System.IO.MemoryStream()
-        ' Format tag 1, 2 channels, 44100 samples per second, 16 bits per sample.
-        Dim SoundGenerator As New SoundGenerator(MemoryStream, New RiffWaveFmtChunkSettings(1, 2, 44100, 16))
+        ' Format tag 1, 1 channel, 44100 samples per second, 16 bits per sample.
+        Dim SoundGenerator As New SoundGenerator(MemoryStream, New RiffWaveFmtChunkSettings(1, 1, 44100, 16))
         Dim Player As New Media.SoundPlayer
 
         ' Short.MaxValue picks the Short overload of AppendSine. That overload only accepts a
@@ -98,6 +98,7 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
                 bwWriter.Write(elongationsBytes)
+                intCurrentLength += elongationsBytes.Length
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Byte.")
             End If
@@ -117,6 +118,7 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
                 bwWriter.Write(elongationsBytes)
+                intCurrentLength += elongationsBytes.Length
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int16.")
             End If
@@ -133,6 +135,7 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
                 bwWriter.Write(elongationsBytes)
+                intCurrentLength += elongationsBytes.Length
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int32.")
             End If
@@ -148,7 +151,7 @@ Public Class Form1
             ' The sample width must equal the size of T, e.g. a 2-byte T needs 16 bits per sample.
             If rwfcsChunkSettings.BitsPerSample = (tSize * 8) Then
                 Dim position As Long = strmStream.Position
-                Dim elongationsBytes(Buffer.ByteLength(elongations) - 1) As Byte
+                Dim elongationsBytes(tSize * elongations.Length - 1) As Byte
                 For n = 0 To elongations.Length - 1
                     Runtime.InteropServices.Marshal.Copy(Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(elongations, n), elongationsBytes, tSize * n, tSize)
                 Next
@@ -158,6 +161,7 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
                 bwWriter.Write(elongationsBytes)
+                intCurrentLength += elongationsBytes.Length
             Else
                 Throw New FormatException(String.Format("The current sound generator does not support elongations of the type {0}.", tType.FullName))
             End If
@@ -190,6 +194,8 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + intLength + 32)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
+                intCurrentLength += intLength
+                strmStream.Seek(position, IO.SeekOrigin.Begin)
 
                 For n As Long = 1 To Math.Floor(dblWaveOffset)
                     bwWriter.Write(bteCopy)
@@ -226,6 +232,8 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + intLength + 32)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
+                intCurrentLength += intLength
+                strmStream.Seek(position, IO.SeekOrigin.Begin)
 
                 ' Math.Floor keeps only whole periods, so a duration shorter than one period
                 ' writes nothing here.
@@ -257,6 +265,8 @@ Public Class Form1
                 bwWriter.Write(intCurrentLength + intLength + 32)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
+                intCurrentLength += intLength
+                strmStream.Seek(position, IO.SeekOrigin.Begin)
 
                 For n As Long = 1 To Math.Floor(dblWaveOffset)
                     bwWriter.Write(bteCopy)
@@ -281,13 +291,13 @@ Public Class Form1
 
         Public ReadOnly Property BlockAlign() As Short
             Get
-                ' Bytes per sample frame: 2 channels * 16 bits \ 8 = 4.
+                ' Bytes per sample frame: 1 channel * 16 bits \ 8 = 2.
                 Return (CType(NumberChanels * BitsPerSample, Short) \ 8)
             End Get
         End Property
         Public ReadOnly Property BytesPerSecond() As Integer
             Get
-                ' Multiply before dividing: 44100 * 2 * 16 \ 8 = 176400 bytes per second.
+                ' Multiply before dividing: 44100 * 1 * 16 \ 8 = 88200 bytes per second.
                 Return (SampleRate * NumberChanels * BitsPerSample) \ 8
             End Get
         End Property
