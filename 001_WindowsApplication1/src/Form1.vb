@@ -428,7 +428,6 @@ Public Class Form1
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
                 Me.intCurrentLength += intFinalBufferLength
-                ' The samples go where the data left off, after those already appended.
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
                 For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
@@ -488,7 +487,6 @@ Public Class Form1
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
                 Me.intCurrentLength += intFinalBufferLength
-                ' The samples go where the data left off, after those already appended.
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
                 For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
