@@ -64,21 +64,22 @@ Public Module Sound
     End Function
 
     ' Waits until the file has stopped growing, then reads its format and first channel.
-    Public Function Recorded(ByVal file As String) As Recording
+    Public Function Recorded(ByVal output As String) As Recording
         Dim size As Long = -1
         For tries = 1 To 50
             Threading.Thread.Sleep(300)
-            Dim now As Long = If(IO.File.Exists(file), New FileInfo(file).Length, -1)
+            Dim now As Long = If(File.Exists(output), New FileInfo(output).Length, -1)
             If now > 44 AndAlso now = size Then Exit For
             size = now
         Next
-        Return Read(IO.File.ReadAllBytes(file))
+        Return Read(File.ReadAllBytes(output))
     End Function
 
     Public Function Read(ByVal bytes() As Byte) As Recording
         Dim result As New Recording
-        Dim fmt As Integer = Text.Encoding.ASCII.GetString(bytes).IndexOf("fmt ") + 8
-        Dim data As Integer = Text.Encoding.ASCII.GetString(bytes).IndexOf("data") + 8
+        Dim chunks As String = Text.Encoding.ASCII.GetString(bytes)
+        Dim fmt As Integer = chunks.IndexOf("fmt ") + 8
+        Dim data As Integer = chunks.IndexOf("data") + 8
         result.Channels = BitConverter.ToInt16(bytes, fmt + 2)
         result.Rate = BitConverter.ToInt32(bytes, fmt + 4)
         result.Bits = BitConverter.ToInt16(bytes, fmt + 14)
@@ -101,8 +102,9 @@ Public Module Sound
 
     ' The first and the last sample louder than the threshold.
     Public Function Audible(ByVal sound As Recording, ByVal threshold As Integer) As Integer()
-        Dim loud = Enumerable.Range(0, sound.Samples.Length).Where(Function(i) Math.Abs(CInt(sound.Samples(i))) > threshold)
-        Return If(loud.Any(), {loud.First(), loud.Last()}, {})
+        Dim loud As Predicate(Of Short) = Function(sample) Math.Abs(CInt(sample)) > threshold
+        Dim first As Integer = Array.FindIndex(sound.Samples, loud)
+        Return If(first < 0, {}, {first, Array.FindLastIndex(sound.Samples, loud)})
     End Function
 
 End Module

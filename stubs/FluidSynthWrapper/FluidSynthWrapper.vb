@@ -82,13 +82,10 @@ Public Class Synthesizer
 End Class
 
 Public Class AudioDriver
-    Friend ReadOnly Handle As IntPtr
-
     Public Sub New(ByVal settings As Settings, ByVal synthesizer As Synthesizer)
-        Handle = new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
-        If Handle = IntPtr.Zero Then
+        If new_fluid_audio_driver(settings.Handle, synthesizer.Handle) = IntPtr.Zero Then
             fluid_settings_setstr(settings.Handle, "audio.driver", "file")
-            Handle = new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
+            new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
         End If
     End Sub
 End Class
