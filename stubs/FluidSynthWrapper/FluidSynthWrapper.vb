@@ -2,7 +2,8 @@
 ' Form1 calls, handed on to the real FluidSynth (libfluidsynth.so.3). Where FluidSynth has
 ' no audio driver of the requested name ("dsound" is Windows-only), AudioDriver stands in for
 ' the sound device with FluidSynth's "file" driver, which writes fluidsynth.wav in the working
-' folder in real time.
+' folder in real time. The driver is ended when the process exits, so its thread does not
+' write on while the process is torn down.
 Friend Module NativeMethods
     Friend Declare Function new_fluid_settings Lib "libfluidsynth.so.3" () As IntPtr
     Friend Declare Function fluid_settings_setstr Lib "libfluidsynth.so.3" (ByVal settings As IntPtr, ByVal name As String, ByVal value As String) As Integer
@@ -10,6 +11,7 @@ Friend Module NativeMethods
     Friend Declare Function fluid_settings_setnum Lib "libfluidsynth.so.3" (ByVal settings As IntPtr, ByVal name As String, ByVal value As Double) As Integer
     Friend Declare Function new_fluid_synth Lib "libfluidsynth.so.3" (ByVal settings As IntPtr) As IntPtr
     Friend Declare Function new_fluid_audio_driver Lib "libfluidsynth.so.3" (ByVal settings As IntPtr, ByVal synth As IntPtr) As IntPtr
+    Friend Declare Sub delete_fluid_audio_driver Lib "libfluidsynth.so.3" (ByVal driver As IntPtr)
     Friend Declare Function fluid_is_soundfont Lib "libfluidsynth.so.3" (ByVal filename As String) As Integer
     Friend Declare Function fluid_synth_sfload Lib "libfluidsynth.so.3" (ByVal synth As IntPtr, ByVal filename As String, ByVal resetPresets As Integer) As Integer
     Friend Declare Function fluid_synth_program_change Lib "libfluidsynth.so.3" (ByVal synth As IntPtr, ByVal chan As Integer, ByVal prog As Integer) As Integer
@@ -83,9 +85,13 @@ End Class
 
 Public Class AudioDriver
     Public Sub New(ByVal settings As Settings, ByVal synthesizer As Synthesizer)
-        If new_fluid_audio_driver(settings.Handle, synthesizer.Handle) = IntPtr.Zero Then
+        Dim driver As IntPtr = new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
+        If driver = IntPtr.Zero Then
             fluid_settings_setstr(settings.Handle, "audio.driver", "file")
-            new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
+            driver = new_fluid_audio_driver(settings.Handle, synthesizer.Handle)
+        End If
+        If driver <> IntPtr.Zero Then
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() delete_fluid_audio_driver(driver)
         End If
     End Sub
 End Class
