@@ -123,7 +123,7 @@ Public Class Form1
             ' This position is remembered so that each append can overwrite the size field in
             ' place. BinaryWriter writes each Int32 as four little-endian bytes.
             lngLengthOffset = destination.Position
-            bwWriter.Write(32)
+            bwWriter.Write(36)
 
             bwWriter.Write(1163280727)
             bwWriter.Write(544501094)
@@ -173,7 +173,7 @@ Public Class Form1
                 Buffer.BlockCopy(elongations, 0, bytConvertedElongations, 0, bytConvertedElongations.Length)
 
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length)
 
@@ -209,7 +209,7 @@ Public Class Form1
                 Buffer.BlockCopy(elongations, 0, bytConvertedElongations, 0, bytConvertedElongations.Length)
 
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length)
 
@@ -234,7 +234,7 @@ Public Class Form1
             Dim lngOldPosition As Long
             Dim bytConvertedElongations() As Byte
 
-            If Me.rwfcsChunkSettings.BitsPerSample <> 16 Then
+            If Me.rwfcsChunkSettings.BitsPerSample <> 32 Then
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int32.")
             Else
 
@@ -243,7 +243,7 @@ Public Class Form1
                 Buffer.BlockCopy(elongations, 0, bytConvertedElongations, 0, bytConvertedElongations.Length)
 
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length)
 
@@ -271,6 +271,7 @@ Public Class Form1
             Dim bytConvertedElongations() As Byte
             Dim intC As Integer
             Dim satCustomAttributes() As StructLayoutAttribute
+            Dim gchElongations As GCHandle
             tybElements = GetType(T)
             intSize = Marshal.SizeOf(tybElements)
             satCustomAttributes = tybElements.GetCustomAttributes(GetType(StructLayoutAttribute), False)
@@ -286,6 +287,8 @@ Public Class Form1
                 ' width, for example a 2-byte structure for 16 bits per sample.
                 lngOldPosition = Me.strmStream.Position
                 ReDim bytConvertedElongations(intSize * elongations.Length - 1)
+                ' The array is pinned, so the collector cannot move it while its elements are read.
+                gchElongations = GCHandle.Alloc(elongations, GCHandleType.Pinned)
 
                 For intC = 0 To elongations.Length - 1
                     ' Each element lands at offset intSize * intC, so element 3 of a 2-byte type
@@ -293,9 +296,10 @@ Public Class Form1
                     Marshal.Copy( _
                         Marshal.UnsafeAddrOfPinnedArrayElement(elongations, intC), bytConvertedElongations, intSize * intC, intSize)
                 Next
+                gchElongations.Free()
 
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + bytConvertedElongations.Length)
 
@@ -360,7 +364,7 @@ Public Class Form1
                 ' 1076 bytes, so 1 s at 82 Hz gives 1076 * 82 = 88232.
                 intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
                 Me.intCurrentLength += intFinalBufferLength
@@ -424,7 +428,7 @@ Public Class Form1
                 lngOldPosition = Me.strmStream.Position
                 intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
                 Me.intCurrentLength += intFinalBufferLength
@@ -468,7 +472,7 @@ Public Class Form1
             Dim satElongation() As Int32
             tybElements = GetType(Int32)
 
-            If Me.rwfcsChunkSettings.BitsPerSample <> 16 Then
+            If Me.rwfcsChunkSettings.BitsPerSample <> 32 Then
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int32.")
             Else
                 satElongation = Array.CreateInstance(tybElements, CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
@@ -483,7 +487,7 @@ Public Class Form1
                 lngOldPosition = Me.strmStream.Position
                 intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
-                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 32)
+                Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength)
                 Me.intCurrentLength += intFinalBufferLength

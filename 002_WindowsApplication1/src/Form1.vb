@@ -65,7 +65,7 @@ Public Class Form1
             bwWriter.Write(&H46464952) '" R I F F"
             lngLengthOffset = destination.Position
             ' Placeholder value, overwritten by the first append.
-            bwWriter.Write(&H20) '' total length -8
+            bwWriter.Write(&H24) '' total length -8
             bwWriter.Write(&H45564157) '' " W A V E "
             bwWriter.Write(&H20746D66) '' " f m t "
             bwWriter.Write(&H10) '' Length is 16 bytes
@@ -93,7 +93,7 @@ Public Class Form1
                 Buffer.BlockCopy(elongations, 0, elongationsBytes, 0, elongationsBytes.Length) ''将指定数量的字节从指定源数组中的指定字节偏移量复制到指定目标数组中的指定字节偏移量。
 
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 32)
+                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
@@ -113,7 +113,7 @@ Public Class Form1
                 Buffer.BlockCopy(elongations, 0, elongationsBytes, 0, elongationsBytes.Length)
 
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 32)
+                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
@@ -124,13 +124,13 @@ Public Class Form1
             End If
         End Sub
         Public Sub Append(ByVal elongations() As Integer) '' int[]
-            If rwfcsChunkSettings.BitsPerSample = 16 Then
+            If rwfcsChunkSettings.BitsPerSample = 32 Then
                 Dim position As Long = strmStream.Position
                 Dim elongationsBytes(Buffer.ByteLength(elongations) - 1) As Byte
                 Buffer.BlockCopy(elongations, 0, elongationsBytes, 0, elongationsBytes.Length)
 
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 32)
+                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
@@ -152,11 +152,14 @@ Public Class Form1
             If rwfcsChunkSettings.BitsPerSample = (tSize * 8) Then
                 Dim position As Long = strmStream.Position
                 Dim elongationsBytes(tSize * elongations.Length - 1) As Byte
+                ' Pinned, so the array cannot move while its elements are copied.
+                Dim pinned As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(elongations, Runtime.InteropServices.GCHandleType.Pinned)
                 For n = 0 To elongations.Length - 1
                     Runtime.InteropServices.Marshal.Copy(Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(elongations, n), elongationsBytes, tSize * n, tSize)
                 Next
+                pinned.Free()
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 32)
+                bwWriter.Write(intCurrentLength + elongationsBytes.Length + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + elongationsBytes.Length)
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
@@ -191,7 +194,7 @@ Public Class Form1
                 ' The length fields are patched before any sample is written, so they already
                 ' cover the whole tone the loops below append.
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + intLength + 32)
+                bwWriter.Write(intCurrentLength + intLength + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
                 intCurrentLength += intLength
@@ -229,7 +232,7 @@ Public Class Form1
                 ' 100 Hz over 10 s.
                 Dim intLength As Integer = bteCopy.Length * dblWaveOffset
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + intLength + 32)
+                bwWriter.Write(intCurrentLength + intLength + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
                 intCurrentLength += intLength
@@ -247,7 +250,7 @@ Public Class Form1
             End If
         End Sub
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As Integer, ByVal duration As TimeSpan)
-            If rwfcsChunkSettings.BitsPerSample = 16 Then
+            If rwfcsChunkSettings.BitsPerSample = 32 Then
                 Dim tType As Type = GetType(Integer)
                 Dim intSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
                 Dim intWave() As Integer = Array.CreateInstance(tType, {intSamplesPerWave})
@@ -262,7 +265,7 @@ Public Class Form1
                 Dim position As Long = strmStream.Position
                 Dim intLength As Integer = bteCopy.Length * dblWaveOffset
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
-                bwWriter.Write(intCurrentLength + intLength + 32)
+                bwWriter.Write(intCurrentLength + intLength + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength)
                 intCurrentLength += intLength
