@@ -709,9 +709,9 @@ Public Class Form1
             temp_Duration = selectDuration.Value
             temp_IntDuration = SelectTime.Value
 
-            ' The body always runs at least once. It stops when cnt reaches Round(1000 /
+            ' The body always runs at least once. It stops when cnt passes Round(1000 /
             ' temp_Duration * temp_IntDuration); with 250 ms notes and 2 s total the target is 8,
-            ' reached after seven notes. selectDuration has a minimum of 10, so the division never
+            ' so eight notes play. selectDuration has a minimum of 10, so the division never
             ' sees 0.
             Do
                 settings.SynthGain = 5.0
@@ -722,7 +722,7 @@ Public Class Form1
                 synthesizer.NoteOff(0, temp_Tone)
                 System.Console.WriteLine("ToneCounter=" & cnt)
                 cnt = cnt + 1
-            Loop Until cnt >= Math.Round((1000 / temp_Duration) * (temp_IntDuration), 0)
+            Loop Until cnt > Math.Round((1000 / temp_Duration) * (temp_IntDuration), 0)
         Else
             MsgBox("error - can not load soundfont")
         End If

@@ -50,12 +50,12 @@ Public Class FormTests
         Slide(Find(Of TrackBar)(form, "frequenzTrackbar"), 40)
         Slide(Find(Of TrackBar)(form, "selectDuration"), 250)
         Slide(Find(Of TrackBar)(form, "SelectTime"), 2)
-        Assert.Equal(Enumerable.Range(1, 7).Select(Function(n) "ToneCounter=" & n), Printed(Sub() Raise(Find(Of Button)(form, "Button7"), "OnClick")))
+        Assert.Equal(Enumerable.Range(1, 8).Select(Function(n) "ToneCounter=" & n), Printed(Sub() Raise(Find(Of Button)(form, "Button7"), "OnClick")))
         Threading.Thread.Sleep(500)
-        ' Seven notes of 250 ms at key 40, E2.
+        ' Eight notes of 250 ms at key 40, E2.
         Dim sound As Recording = Read(File.ReadAllBytes("fluidsynth.wav"))
         Dim heard() As Integer = Audible(sound, 1000)
-        Assert.Equal(1.75, (heard(1) - heard(0)) / sound.Rate, 0.1)
+        Assert.Equal(2.0, (heard(1) - heard(0)) / sound.Rate, 0.1)
         Assert.Equal(82.4, Pitch(sound, heard(0), heard(1) - heard(0)), 2.0)
     End Sub
 
