@@ -331,15 +331,13 @@ Public Class Form1
         ''' In case the current instance cause crashes by non-corresponding elongations.
         ''' </exception>
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As SByte, ByVal duration As TimeSpan)
-            Dim tybElements As Type
             Dim dblTotalPeriods As Double
-            Dim bytOneBuer() As Byte
+            Dim bytOnePeriod() As Byte
             Dim lngOldPosition As Long
             Dim intFinalBufferLength As Integer
             Dim lngCycle As Long
             Dim lngBufferCounter As Long
-            Dim satElongation() As Byte
-            tybElements = GetType(Byte)
+            Dim bytElongation() As Byte
 
             If Me.rwfcsChunkSettings.BitsPerSample <> 8 Then
                 Throw New FormatException("The current sound generator does not support elongations of the type System.SByte.")
@@ -348,21 +346,21 @@ Public Class Form1
                 ' is Round(537.8) = 538, so the tone actually plays at 44100 / 538 ≈ 81.97 Hz. A
                 ' frequency of 0 makes the division infinite, and CLng then throws
                 ' OverflowException.
-                satElongation = Array.CreateInstance(tybElements, CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
+                bytElongation = Array.CreateInstance(GetType(Byte), CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
                 dblTotalPeriods = duration.TotalSeconds * frequency
 
-                For lngCycle = 0 To satElongation.Length - 1
+                For lngCycle = 0 To bytElongation.Length - 1
                     ' The signed value is shifted by &H80 into the unsigned byte range. With
                     ' amplitude 127 the peak is 255, the trough is 1 and the zero line is 128.
-                    satElongation.SetValue(CByte(&H80I + CSByte(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate)))), lngCycle)
+                    bytElongation.SetValue(CByte(&H80I + CSByte(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate)))), lngCycle)
                 Next
 
-                ReDim bytOneBuer(Buffer.ByteLength(satElongation) - 1)
-                Buffer.BlockCopy(satElongation, 0, bytOneBuer, 0, bytOneBuer.Length)
+                ReDim bytOnePeriod(Buffer.ByteLength(bytElongation) - 1)
+                Buffer.BlockCopy(bytElongation, 0, bytOnePeriod, 0, bytOnePeriod.Length)
                 lngOldPosition = Me.strmStream.Position
                 ' This is the byte count for the whole tone. One period of 538 Int16 samples is
                 ' 1076 bytes, so 1 s at 82 Hz gives 1076 * 82 = 88232.
-                intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
+                intFinalBufferLength = CInt(Math.Round(bytOnePeriod.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
@@ -374,11 +372,11 @@ Public Class Form1
                 ' Whole periods go out first, then a rounded share of one period for the fraction.
                 ' For example, 0.5 s at 5 Hz is 2.5 periods: two full buffers of 17640 bytes, then
                 ' Round(17640 * 0.5) = 8820 bytes.
-                For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
-                    Me.bwWriter.Write(bytOneBuer)
+                For lngBufferCounter = 1 To CLng(Math.Floor(dblTotalPeriods))
+                    Me.bwWriter.Write(bytOnePeriod)
                 Next
 
-                Me.bwWriter.Write(bytOneBuer, 0, CInt(Math.Round(bytOneBuer.Length * (dblTotalPeriods Mod 1))))
+                Me.bwWriter.Write(bytOnePeriod, 0, CInt(Math.Round(bytOnePeriod.Length * (dblTotalPeriods Mod 1))))
             End If
         End Sub
 
@@ -401,32 +399,30 @@ Public Class Form1
         ''' In case the current instance cause crashes by non-corresponding elongations.
         ''' </exception>
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As Int16, ByVal duration As TimeSpan)
-            Dim tybElements As Type
             Dim dblTotalPeriods As Double
-            Dim bytOneBuer() As Byte
+            Dim bytOnePeriod() As Byte
             Dim lngOldPosition As Long
             Dim intFinalBufferLength As Integer
             Dim lngCycle As Long
             Dim lngBufferCounter As Long
-            Dim satElongation() As Short
-            tybElements = GetType(Int16)
+            Dim shoElongation() As Short
 
             If Me.rwfcsChunkSettings.BitsPerSample <> 16 Then
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int16.")
             Else
-                satElongation = Array.CreateInstance(tybElements, CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
+                shoElongation = Array.CreateInstance(GetType(Int16), CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
                 dblTotalPeriods = duration.TotalSeconds * frequency
 
-                For lngCycle = 0 To satElongation.Length - 1
+                For lngCycle = 0 To shoElongation.Length - 1
                     ' With amplitude Short.MaxValue the values stay within -32767..32767, so
                     ' CShort cannot overflow.
-                    satElongation.SetValue(CShort(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate))), lngCycle)
+                    shoElongation.SetValue(CShort(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate))), lngCycle)
                 Next
 
-                ReDim bytOneBuer(Buffer.ByteLength(satElongation) - 1)
-                Buffer.BlockCopy(satElongation, 0, bytOneBuer, 0, bytOneBuer.Length)
+                ReDim bytOnePeriod(Buffer.ByteLength(shoElongation) - 1)
+                Buffer.BlockCopy(shoElongation, 0, bytOnePeriod, 0, bytOnePeriod.Length)
                 lngOldPosition = Me.strmStream.Position
-                intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
+                intFinalBufferLength = CInt(Math.Round(bytOnePeriod.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
@@ -434,11 +430,11 @@ Public Class Form1
                 Me.intCurrentLength += intFinalBufferLength
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
-                For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
-                    Me.bwWriter.Write(bytOneBuer)
+                For lngBufferCounter = 1 To CLng(Math.Floor(dblTotalPeriods))
+                    Me.bwWriter.Write(bytOnePeriod)
                 Next
 
-                Me.bwWriter.Write(bytOneBuer, 0, CInt(Math.Round(bytOneBuer.Length * (dblTotalPeriods Mod 1))))
+                Me.bwWriter.Write(bytOnePeriod, 0, CInt(Math.Round(bytOnePeriod.Length * (dblTotalPeriods Mod 1))))
             End If
 
         End Sub
@@ -462,30 +458,28 @@ Public Class Form1
         ''' In case the current instance cause crashes by non-corresponding elongations.
         ''' </exception>
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As Int32, ByVal duration As TimeSpan)
-            Dim tybElements As Type
             Dim dblTotalPeriods As Double
-            Dim bytOneBuer() As Byte
+            Dim bytOnePeriod() As Byte
             Dim lngOldPosition As Long
             Dim intFinalBufferLength As Integer
             Dim lngCycle As Long
             Dim lngBufferCounter As Long
-            Dim satElongation() As Int32
-            tybElements = GetType(Int32)
+            Dim intElongation() As Int32
 
             If Me.rwfcsChunkSettings.BitsPerSample <> 32 Then
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int32.")
             Else
-                satElongation = Array.CreateInstance(tybElements, CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
+                intElongation = Array.CreateInstance(GetType(Int32), CLng(Math.Round(Me.rwfcsChunkSettings.SampleRate / frequency)))
                 dblTotalPeriods = duration.TotalSeconds * frequency
 
-                For lngCycle = 0 To satElongation.Length - 1
-                    satElongation.SetValue(CInt(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate))), lngCycle)
+                For lngCycle = 0 To intElongation.Length - 1
+                    intElongation.SetValue(CInt(Math.Round(amplitude * Math.Sin((2 * lngCycle * Math.PI * frequency) / Me.rwfcsChunkSettings.SampleRate))), lngCycle)
                 Next
 
-                ReDim bytOneBuer(Buffer.ByteLength(satElongation) - 1)
-                Buffer.BlockCopy(satElongation, 0, bytOneBuer, 0, bytOneBuer.Length)
+                ReDim bytOnePeriod(Buffer.ByteLength(intElongation) - 1)
+                Buffer.BlockCopy(intElongation, 0, bytOnePeriod, 0, bytOnePeriod.Length)
                 lngOldPosition = Me.strmStream.Position
-                intFinalBufferLength = CInt(Math.Round(bytOneBuer.Length * dblTotalPeriods))
+                intFinalBufferLength = CInt(Math.Round(bytOnePeriod.Length * dblTotalPeriods))
                 Me.strmStream.Seek(Me.lngLengthOffset, SeekOrigin.Begin)
                 Me.bwWriter.Write(Me.intCurrentLength + intFinalBufferLength + 36)
                 Me.strmStream.Seek(Me.lngDataLengthOffset, SeekOrigin.Begin)
@@ -493,11 +487,11 @@ Public Class Form1
                 Me.intCurrentLength += intFinalBufferLength
                 Me.strmStream.Seek(lngOldPosition, SeekOrigin.Begin)
 
-                For lngBufferCounter = CLng(1) To CLng(Math.Floor(dblTotalPeriods))
-                    Me.bwWriter.Write(bytOneBuer)
+                For lngBufferCounter = 1 To CLng(Math.Floor(dblTotalPeriods))
+                    Me.bwWriter.Write(bytOnePeriod)
                 Next
 
-                Me.bwWriter.Write(bytOneBuer, 0, CInt(Math.Round(bytOneBuer.Length * (dblTotalPeriods Mod 1))))
+                Me.bwWriter.Write(bytOnePeriod, 0, CInt(Math.Round(bytOnePeriod.Length * (dblTotalPeriods Mod 1))))
             End If
 
         End Sub
