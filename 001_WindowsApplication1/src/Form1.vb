@@ -537,7 +537,7 @@ Public Class Form1
 
         ' TrackBar2 runs from 1 to 10, so the tone lasts 1 to 10 seconds. At 5 Hz one period is
         ' 8820 samples, and 1 s is 88200 bytes.
-        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(Integer.Parse(TrackBar2.Value) * 1000))
+        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(TrackBar2.Value * 1000))
 
         ' The generator leaves the position after the last sample, so the stream is rewound before
         ' the player gets it.
@@ -565,7 +565,7 @@ Public Class Form1
 
         Tone = 82
 
-        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(Integer.Parse(TrackBar3.Value) * 1000))
+        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(TrackBar3.Value * 1000))
 
         msBuffer.Seek(0, SeekOrigin.Begin)
 
@@ -589,7 +589,7 @@ Public Class Form1
 
         Tone = 100
 
-        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(Integer.Parse(TrackBar4.Value) * 1000))
+        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(TrackBar4.Value * 1000))
 
         msBuffer.Seek(0, SeekOrigin.Begin)
 
@@ -614,7 +614,7 @@ Public Class Form1
 
         Tone = 200
 
-        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(Integer.Parse(TrackBar5.Value) * 1000))
+        sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(TrackBar5.Value * 1000))
 
         msBuffer.Seek(0, SeekOrigin.Begin)
 
@@ -640,7 +640,7 @@ Public Class Form1
         ' The relative path is resolved against the process's current directory. If the file fails
         ' the check, only a message box is shown.
         If FluidSynthWrapper.Synthesizer.IsSoundFont(soundFontPath) Then
-            Dim soundFontId = synthesizer.SFontLoad(soundFontPath)
+            synthesizer.SFontLoad(soundFontPath)
 
 
             ' Set the sound font for channel zero.
@@ -689,22 +689,22 @@ Public Class Form1
         soundFontPath = "sounds\gorts.sf2"
 
         If FluidSynthWrapper.Synthesizer.IsSoundFont(soundFontPath) Then
-            Dim soundFontId = synthesizer.SFontLoad(soundFontPath)
+            synthesizer.SFontLoad(soundFontPath)
             ' Set the sound font for channel zero.
             synthesizer.ProgChange(0, 0)
 
             Dim cnt As Double = 1
             Dim temp_Tone As Integer
             Dim temp_Duration As Integer
-            Dim temp_IntDuration As Integer
+            Dim temp_TotalTime As Integer
 
             ' The trackbar value (20 to 60) is passed to NoteOn as the key number.
             temp_Tone = frequenzTrackbar.Value
             temp_Duration = selectDuration.Value
-            temp_IntDuration = SelectTime.Value
+            temp_TotalTime = SelectTime.Value
 
             ' The body always runs at least once. It stops when cnt passes Round(1000 /
-            ' temp_Duration * temp_IntDuration); with 250 ms notes and 2 s total the target is 8,
+            ' temp_Duration * temp_TotalTime); with 250 ms notes and 2 s total the target is 8,
             ' so eight notes play. selectDuration has a minimum of 10, so the division never
             ' sees 0.
             Do
@@ -716,7 +716,7 @@ Public Class Form1
                 synthesizer.NoteOff(0, temp_Tone)
                 System.Console.WriteLine("ToneCounter=" & cnt)
                 cnt = cnt + 1
-            Loop Until cnt > Math.Round((1000 / temp_Duration) * (temp_IntDuration), 0)
+            Loop Until cnt > Math.Round((1000 / temp_Duration) * (temp_TotalTime), 0)
         Else
             MsgBox("error - can not load soundfont")
         End If
@@ -743,7 +743,7 @@ Public Class Form1
 
             Tone = 82
 
-            sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(Integer.Parse(TrackBar4.Value) * 1000))
+            sgGenerator.AppendSine(Tone, Short.MaxValue, TimeSpan.FromMilliseconds(TrackBar4.Value * 1000))
 
             msBuffer.Seek(0, SeekOrigin.Begin)
 
@@ -761,8 +761,7 @@ Public Class Form1
     End Sub
 
     Private Sub SelectTime_Scroll(sender As System.Object, e As System.EventArgs) Handles SelectTime.Scroll
-        Dim tot As Integer = SelectTime.Value
-        txtTotalTime.Text = tot & "sec."
+        txtTotalTime.Text = SelectTime.Value & "sec."
     End Sub
 
 
