@@ -119,14 +119,14 @@ Public Class Form1
             ' to the two size fields recorded here.
             bwWriter = New BinaryWriter(destination)
 
-            bwWriter.Write(1179011410)
+            bwWriter.Write(&H46464952) ' "RIFF"
             ' This position is remembered so that each append can overwrite the size field in
             ' place. BinaryWriter writes each Int32 as four little-endian bytes.
             lngLengthOffset = destination.Position
             bwWriter.Write(36)
 
-            bwWriter.Write(1163280727)
-            bwWriter.Write(544501094)
+            bwWriter.Write(&H45564157) ' "WAVE"
+            bwWriter.Write(&H20746D66) ' "fmt "
             bwWriter.Write(16)
 
             bwWriter.Write(bufferSettings.FormatTag)
@@ -136,7 +136,7 @@ Public Class Form1
             bwWriter.Write(bufferSettings.BlockAlign)
             bwWriter.Write(bufferSettings.BitsPerSample)
 
-            bwWriter.Write(1635017060)
+            bwWriter.Write(&H61746164) ' "data"
             ' This second size field counts the sample bytes alone. It stays 0 until the first
             ' append.
             lngDataLengthOffset = destination.Position
