@@ -144,7 +144,7 @@ Public Class Form1
             Dim tType As Type = GetType(T)
             Dim tSize As Integer = Runtime.InteropServices.Marshal.SizeOf(tType)
             Dim slaAttributes() As System.Runtime.InteropServices.StructLayoutAttribute
-            slaAttributes = CType(tType.GetCustomAttributes(GetType(System.Runtime.InteropServices.StructLayoutAttribute), False), System.Runtime.InteropServices.StructLayoutAttribute())
+            slaAttributes = tType.GetCustomAttributes(GetType(System.Runtime.InteropServices.StructLayoutAttribute), False)
             If tType.IsValueType = False AndAlso Not (slaAttributes.Length = 1 AndAlso slaAttributes(0).Value <> Runtime.InteropServices.LayoutKind.Auto) Then
                 Throw New ArgumentException("T is not a value type or its System.Runtime.InteropServices.StructLayoutAttribute is not specified in a correct way. System.Runtime.InteropServices.StructLayoutAttribute.Value mustnot be System.Runtime.InteropServices.LayoutKind.Auto.")
             End If
@@ -173,13 +173,13 @@ Public Class Form1
         ''插入一段正弦波
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As SByte, ByVal duration As TimeSpan)
             If rwfcsChunkSettings.BitsPerSample = 8 Then
-                Dim tType As Type = GetType(Byte) ''Byte是表示0~255的整數數值型別。它設計用來儲存0~255之整數之類的小於等於255的整數值，用來儲存小的整數值更可節省記憶體。
+                ''Byte是表示0~255的整數數值型別。它設計用來儲存0~255之整數之類的小於等於255的整數值，用來儲存小的整數值更可節省記憶體。
                 ' Samples in one stored period, rounded to a whole number: 44100 / 100 = 441,
                 ' while 44100 / 1000 = 44.1 becomes 44.
-                Dim intSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
-                Dim bteWave() As Byte = Array.CreateInstance(tType, {intSamplesPerWave})
+                Dim lngSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
+                Dim bteWave() As Byte = Array.CreateInstance(GetType(Byte), {lngSamplesPerWave})
                 ' Number of periods to write, e.g. 10 s at 100 Hz gives 1000.
-                Dim dblWaveOffset As Double = (duration.TotalSeconds * frequency)
+                Dim dblTotalPeriods As Double = (duration.TotalSeconds * frequency)
                 For n As Long = 0 To bteWave.Length - 1
                     ' 8-bit samples are unsigned and centred on 128. Amplitudes up to 127 in
                     ' magnitude keep the sum in 1..255, but -128 can overflow CSByte.
@@ -190,7 +190,7 @@ Public Class Form1
                 Buffer.BlockCopy(bteWave, 0, bteCopy, 0, bteCopy.Length)
 
                 Dim position As Long = strmStream.Position
-                Dim intLength As Integer = bteCopy.Length * dblWaveOffset
+                Dim intLength As Integer = bteCopy.Length * dblTotalPeriods
                 ' The length fields are patched before any sample is written, so they already
                 ' cover the whole tone the loops below append.
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
@@ -200,13 +200,13 @@ Public Class Form1
                 intCurrentLength += intLength
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
 
-                For n As Long = 1 To Math.Floor(dblWaveOffset)
+                For n As Long = 1 To Math.Floor(dblTotalPeriods)
                     bwWriter.Write(bteCopy)
                 Next
 
                 ' Writes the leftover part of a period. For example, 0.25 s at 150 Hz is 37.5
                 ' periods: 37 full copies of the 294-byte period, then its first 147 bytes.
-                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblWaveOffset Mod 1)))
+                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblTotalPeriods Mod 1)))
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.SByte.")
             End If
@@ -214,10 +214,9 @@ Public Class Form1
 
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As Short, ByVal duration As TimeSpan)
             If rwfcsChunkSettings.BitsPerSample = 16 Then
-                Dim tType As Type = GetType(Short)
-                Dim intSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
-                Dim shoWave() As Short = Array.CreateInstance(tType, {intSamplesPerWave})
-                Dim dblWaveOffset As Double = (duration.TotalSeconds * frequency)
+                Dim lngSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
+                Dim shoWave() As Short = Array.CreateInstance(GetType(Short), {lngSamplesPerWave})
+                Dim dblTotalPeriods As Double = (duration.TotalSeconds * frequency)
                 For n As Long = 0 To shoWave.Length - 1
                     ' Amplitudes up to 32767 in magnitude fit CShort, but Short.MinValue can
                     ' overflow at the sine peak.
@@ -230,7 +229,7 @@ Public Class Form1
                 Dim position As Long = strmStream.Position
                 ' Total data bytes are period bytes times periods, e.g. 882 * 1000 = 882000 for
                 ' 100 Hz over 10 s.
-                Dim intLength As Integer = bteCopy.Length * dblWaveOffset
+                Dim intLength As Integer = bteCopy.Length * dblTotalPeriods
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
@@ -240,21 +239,20 @@ Public Class Form1
 
                 ' Math.Floor keeps only whole periods, so a duration shorter than one period
                 ' writes nothing here.
-                For n As Long = 1 To Math.Floor(dblWaveOffset)
+                For n As Long = 1 To Math.Floor(dblTotalPeriods)
                     bwWriter.Write(bteCopy)
                 Next
 
-                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblWaveOffset Mod 1)))
+                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblTotalPeriods Mod 1)))
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int16.")
             End If
         End Sub
         Public Sub AppendSine(ByVal frequency As Double, ByVal amplitude As Integer, ByVal duration As TimeSpan)
             If rwfcsChunkSettings.BitsPerSample = 32 Then
-                Dim tType As Type = GetType(Integer)
-                Dim intSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
-                Dim intWave() As Integer = Array.CreateInstance(tType, {intSamplesPerWave})
-                Dim dblWaveOffset As Double = (duration.TotalSeconds * frequency)
+                Dim lngSamplesPerWave As Long = rwfcsChunkSettings.SampleRate / frequency
+                Dim intWave() As Integer = Array.CreateInstance(GetType(Integer), {lngSamplesPerWave})
+                Dim dblTotalPeriods As Double = (duration.TotalSeconds * frequency)
                 For n As Long = 0 To intWave.Length - 1
                     intWave.SetValue(CInt(amplitude * Math.Sin(2 * n * Math.PI * frequency / rwfcsChunkSettings.SampleRate)), n)
                 Next
@@ -263,7 +261,7 @@ Public Class Form1
                 Buffer.BlockCopy(intWave, 0, bteCopy, 0, bteCopy.Length)
 
                 Dim position As Long = strmStream.Position
-                Dim intLength As Integer = bteCopy.Length * dblWaveOffset
+                Dim intLength As Integer = bteCopy.Length * dblTotalPeriods
                 strmStream.Seek(lngLengthOffset, IO.SeekOrigin.Begin)
                 bwWriter.Write(intCurrentLength + intLength + 36)
                 strmStream.Seek(lngDataLengthOffset, IO.SeekOrigin.Begin)
@@ -271,11 +269,11 @@ Public Class Form1
                 intCurrentLength += intLength
                 strmStream.Seek(position, IO.SeekOrigin.Begin)
 
-                For n As Long = 1 To Math.Floor(dblWaveOffset)
+                For n As Long = 1 To Math.Floor(dblTotalPeriods)
                     bwWriter.Write(bteCopy)
                 Next
 
-                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblWaveOffset Mod 1)))
+                bwWriter.Write(bteCopy, 0, CInt(bteCopy.Length * (dblTotalPeriods Mod 1)))
             Else
                 Throw New FormatException("The current sound generator does not support elongations of the type System.Int32.")
             End If
@@ -295,7 +293,7 @@ Public Class Form1
         Public ReadOnly Property BlockAlign() As Short
             Get
                 ' Bytes per sample frame: 1 channel * 16 bits \ 8 = 2.
-                Return (CType(NumberChanels * BitsPerSample, Short) \ 8)
+                Return (NumberChanels * BitsPerSample) \ 8
             End Get
         End Property
         Public ReadOnly Property BytesPerSecond() As Integer
